@@ -26,6 +26,7 @@ Public Class ViewModel_PCDConnect : Inherits ViewModel_Base
             PCD = PCDConnect.GetPCDApplication
         Else
             IsPCDAccessible = False
+            PCD = Nothing
         End If
         If Not PCD Is Nothing Then
             ' PCDCanPPExecute and IsActivePPAccessible are always set as opposites: no open
