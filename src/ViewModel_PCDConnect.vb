@@ -143,11 +143,10 @@ Public Class ViewModel_PCDConnect : Inherits ViewModel_Base
     ''' </summary>
     Public Property PCDVisiblityToggle As Boolean
         Get
-            Dim result As Boolean = False
             If Not PCD Is Nothing Then
                 Return PCD.Visible
             End If
-            Return result
+            Return False
         End Get
         Set(value As Boolean)
             PCD.Visible = value
