@@ -57,7 +57,7 @@ Public Class ViewModel_PCDConnect : Inherits ViewModel_Base
         ' CanExecute on its own.
         CommandManager.InvalidateRequerySuggested()
     End Sub
-    Private _DispatcherTimer As New DispatcherTimer
+    Private _DispatcherTimer As DispatcherTimer
 #End Region
 
 #Region " PCD "
